@@ -60,6 +60,8 @@ Class Session
                 message = ReadMessage(type)
             End While
         Catch ex As IOException
+        Catch ex As Exception
+            Console.WriteLine(ex)
         Finally
             Db?.Dispose()
             Client.Close()
@@ -162,15 +164,20 @@ Class Session
         Dim nameLength = BitConverter.ToUInt16(message, p)
         p += If(nameLength = &HFFFF, 4, 2 + nameLength * 2) + 2
         Dim values As New List(Of KeyValuePair(Of String, Object))
-        While p < message.Length
-            Dim name = Encoding.Unicode.GetString(message, p + 1, message(p) * 2)
-            p += 2 + message(p) * 2
-            values.Add(New KeyValuePair(Of String, Object)(name, ReadValue(message, p)))
-        End While
+        Try
+            While p < message.Length
+                Dim name = Encoding.Unicode.GetString(message, p + 1, message(p) * 2)
+                p += 2 + message(p) * 2
+                values.Add(New KeyValuePair(Of String, Object)(name, ReadValue(message, p)))
+            End While
+        Catch ex As NotSupportedException
+            SendError(ex.Message)
+            Return
+        End Try
         Execute(CStr(values(0).Value), values.Skip(2).ToList())
     End Sub
 
-    ' Reads one parameter's TYPE_INFO and value; NULL gives Nothing.
+    ' Reads one parameter's TYPE_INFO and value, of the types the program sends; NULL gives Nothing.
     Private Shared Function ReadValue(message As Byte(), ByRef p As Integer) As Object
         Dim type = message(p)
         Dim length As Integer
@@ -182,32 +189,17 @@ Class Session
                 If type = &H68 Then Return message(p - 1) <> 0
                 If type = &H26 Then Return BitConverter.ToInt32(message, p - 4)
                 Return New Date(1900, 1, 1).AddDays(BitConverter.ToInt32(message, p - 8)).AddMilliseconds(BitConverter.ToUInt32(message, p - 4) * 10.0 / 3)
-            Case &HE7 ' NVARCHAR, PLP chunks when its maximum length is 0xFFFF
-                Dim isMax = BitConverter.ToUInt16(message, p + 1) = &HFFFF
-                p += 8
-                If isMax Then
-                    If BitConverter.ToInt64(message, p) = -1 Then p += 8 : Return Nothing
-                    Dim text As New MemoryStream
-                    p += 8
-                    Do
-                        length = BitConverter.ToInt32(message, p)
-                        text.Write(message, p + 4, length)
-                        p += 4 + length
-                    Loop Until length = 0
-                    Return Encoding.Unicode.GetString(text.ToArray())
-                End If
-                length = BitConverter.ToUInt16(message, p)
-                p += 2
+            Case &HE7 ' NVARCHAR: maximum length, collation, length, text
+                length = BitConverter.ToUInt16(message, p + 8)
+                p += 10
                 If length = &HFFFF Then Return Nothing
                 p += length
                 Return Encoding.Unicode.GetString(message, p - length, length)
-            Case &H22, &H63 ' IMAGE, NTEXT (NTEXT has a collation)
-                p += If(type = &H63, 10, 5)
-                length = BitConverter.ToInt32(message, p)
-                p += 4
+            Case &H22 ' IMAGE: maximum length, length, data
+                length = BitConverter.ToInt32(message, p + 5)
+                p += 9
                 If length = -1 Then Return Nothing
                 p += length
-                If type = &H63 Then Return Encoding.Unicode.GetString(message, p - length, length)
                 Return message.Skip(p - length).Take(length).ToArray()
         End Select
         Throw New NotSupportedException("TDS type " & type)
@@ -230,11 +222,17 @@ Class Session
                 End Using
             End Using
         Catch ex As Exception
-            w = NewTokens()
-            ErrorToken(w, 50000, 16, ex.Message)
-            Done(w, 2, 0, 0)
+            SendError(ex.Message)
+            Return
         End Try
         Send(w.BaseStream)
+    End Sub
+
+    ' A statement that fails: ERROR, then DONE with its error bit, so SqlClient raises SqlException.
+    Private Sub SendError(message As String)
+        Dim w = NewTokens()
+        ErrorToken(w, 50000, 16, message)
+        Send(Done(w, 2, 0, 0))
     End Sub
 
     ' COLMETADATA and the ROWs of a result; the column types follow the declared types.
