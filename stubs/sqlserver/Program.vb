@@ -98,15 +98,14 @@ Class Session
 
     Private Function Login(message As Byte()) As Boolean
         Dim name = Encoding.Unicode.GetString(message, BitConverter.ToUInt16(message, 68), BitConverter.ToUInt16(message, 70) * 2)
-        Dim w = NewTokens()
         Try
             Db = Open(name)
         Catch ex As FileNotFoundException
             ' As SQL Server does, a login to a database that doesn't exist is refused with 4060.
-            ErrorToken(w, 4060, 11, "Cannot open database """ & name & """ requested by the login. The login failed.")
-            Send(Done(w, 2, 0, 0))
+            SendError("Cannot open database """ & name & """ requested by the login. The login failed.", 4060, 11)
             Return False
         End Try
+        Dim w = NewTokens()
         Token(w, &HE3, Sub(b)
                            b.Write(CByte(1))
                            BVarchar(b, name)
@@ -228,10 +227,11 @@ Class Session
         Send(w.BaseStream)
     End Sub
 
-    ' A statement that fails: ERROR, then DONE with its error bit, so SqlClient raises SqlException.
-    Private Sub SendError(message As String)
+    ' ERROR, then DONE with its error bit, so SqlClient raises SqlException; a statement that fails
+    ' gets the general number 50000.
+    Private Sub SendError(message As String, Optional number As Integer = 50000, Optional severity As Byte = 16)
         Dim w = NewTokens()
-        ErrorToken(w, 50000, 16, message)
+        ErrorToken(w, number, severity, message)
         Send(Done(w, 2, 0, 0))
     End Sub
 
