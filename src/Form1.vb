@@ -51,7 +51,7 @@ Public Class Form1
 
     ''' <summary>
     ''' GridCount is the index just past the last selected source row taken by Timer1_Tick.
-    ''' Aktarilan counts the rows that passed the card check in this run.
+    ''' Aktarilan counts the rows that passed the card check and were saved in this run.
     ''' </summary>
     Private GridCount As Integer = 0
     Private Aktarilan As Integer = 0
@@ -61,8 +61,8 @@ Public Class Form1
 
 
         Dim mainKey As RegistryKey = Registry.LocalMachine
-        ' CreateSubKey opens the key if it exists and creates it if not.
-        Dim SubKey As RegistryKey = mainKey.CreateSubKey("Software\Microsoft")
+        ' OpenSubKey opens the key read-only, which needs no administrator rights.
+        Dim SubKey As RegistryKey = mainKey.OpenSubKey("Software\Microsoft")
         Try
             ' OpenSubKey returns Nothing for a missing key, so ToString throws and the program
             ' ends with a message.
@@ -84,7 +84,7 @@ Public Class Form1
 
         ' If a SQLEXPRESS subkey is present, the named local instance is used; otherwise the
         ' default local instance "." is used.
-        SubKey = mainKey.CreateSubKey("Software\Microsoft\Microsoft SQL Server")
+        SubKey = mainKey.OpenSubKey("Software\Microsoft\Microsoft SQL Server")
         Try
             a = SubKey.OpenSubKey("SQLEXPRESS").ToString
             AnaFormVeritabaniAdi = ".\SQLEXPRESS"
@@ -142,10 +142,11 @@ Public Class Form1
                 For i = 11 To 257
                     dgAction.Columns(i).Visible = False
                 Next
-                ' Column 232 falls inside the hidden range, so it is shown again here.
-                dgAction.Columns(232).Visible = True
             Catch
             End Try
+            ' Column 232 falls inside the hidden range, so it is shown again here, outside the Try
+            ' so that it is shown even if the hiding loop stops early.
+            dgAction.Columns(232).Visible = True
 
             ' An empty source table ends the program.
             If dgAction.Rows.Count = 0 Then
@@ -406,6 +407,14 @@ Public Class Form1
                 sqlBaglantisi2.Open()
                 YeniKayit.ExecuteNonQuery()
             Catch ex As Exception
+                ' The row was not saved, so it is taken off the counts and the error is shown. The
+                ' timer waits while the message is open.
+                Aktarilan -= 1
+                Label2.Text = "AKTARILAN : " & Aktarilan
+                Label4.Text = "KAYIT EDİLEN " & Aktarilan
+                Timer1.Enabled = False
+                MessageBox.Show(dgAction.Rows(GridCount - 1).Cells(1).Value & " : " & ex.Message, "HATA", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Timer1.Enabled = True
             Finally
                 sqlBaglantisi2.Close()
                 ' Empties every SqlClient connection pool in the process, so the next tick opens a
@@ -444,17 +453,18 @@ Public Class Form1
                     Try
                         sqlBaglantisi2.Open()
                         NewOne.ExecuteNonQuery()
+                    Catch ex As Exception
+                        MessageBox.Show(DataGridView2.Rows(i).Cells(0).Value & " : " & ex.Message, "HATA", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Finally
                         sqlBaglantisi2.Close()
                         SqlClient.SqlConnection.ClearAllPools()
                         sqlBaglantisi2.Dispose()
                         NewOne.Dispose()
-                    Catch ex As Exception
-
                     End Try
                 End If
             Next
 #End Region
-            ' The completion message appears only if at least one row passed the card check.
+            ' The completion message appears only if at least one row was saved.
             If Aktarilan = 0 Then
             Else
                 MessageBox.Show("KAYIT İŞLEMİ TAMAMLANDI !", "BİLGİ", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -72,6 +72,14 @@ Public Class Form1Tests
         End While
     End Sub
 
+    ' Opens the form, selects every row, starts the transfer and waits until it has ended.
+    Private Sub TransferAll()
+        Open()
+        Form.Button3.PerformClick()
+        Form.Button1.PerformClick()
+        Pump(Function() Not Form.Timer1.Enabled)
+    End Sub
+
     Private Shared Function Shown(grid As DataGridView) As String
         Return String.Join(",", From c In grid.Columns.Cast(Of DataGridViewColumn)() Where c.Visible Select c.Index & "=" & c.HeaderText)
     End Function
@@ -108,10 +116,7 @@ Public Class Form1Tests
         Person("EACS_73", "1001", "Ahmet")
         Person("EACS_73", "1002", "Ayşe")
         Person("EACS_73", "1003", "Mehmet")
-        Open()
-        Form.Button3.PerformClick()
-        Form.Button1.PerformClick()
-        Pump(Function() Not Form.Timer1.Enabled)
+        TransferAll()
         Assert.Equal("1001|Ahmet|Ahmetoğlu|ÜRETİM|1234|10000001001|True", Scalar("EACS_74", "SELECT persid || '|' || name || '|' || surname || '|' || department || '|' || sifre1 || '|' || IdentityNo || '|' || apb FROM Personnels WHERE persid = '1001'"))
         Assert.Equal("1002|False", Scalar("EACS_74", "SELECT persid || '|' || apb FROM Personnels WHERE persid = '1002'"))
         Assert.Equal("1", Scalar("EACS_74", "SELECT count(*) FROM Personnels WHERE persid = '1003'"))
@@ -124,12 +129,23 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub TransferShowsARowThatCannotBeSavedAndDoesNotCountIt()
+        Sql("EACS_74", "CREATE UNIQUE INDEX IF NOT EXISTS UniqueIdentityNo ON Personnels (IdentityNo)")
+        Sql("EACS_74", "INSERT INTO Personnels (persid, name, IdentityNo) VALUES ('2002', 'Ayşe', '10000001002')")
+        Person("EACS_73", "1001", "Ahmet")
+        Person("EACS_73", "1002", "Ayşe")
+        TransferAll()
+        Sql("EACS_74", "DROP INDEX UniqueIdentityNo")
+        Assert.Equal("1001", Scalar("EACS_74", "SELECT group_concat(persid) FROM Personnels WHERE persid IN ('1001', '1002')"))
+        Assert.Equal("AKTARILAN : 1", Form.Label2.Text)
+        Assert.Equal("KAYIT EDİLEN 1", Form.Label4.Text)
+        Assert.Equal({"SORU", "HATA", "BİLGİ"}, Answered)
+    End Sub
+
+    <Fact>
     Public Sub TransferOfKnownCardsOnlyGivesNoCompletionMessage()
         Person("EACS_73", "1003", "Mehmet")
-        Open()
-        Form.Button3.PerformClick()
-        Form.Button1.PerformClick()
-        Pump(Function() Not Form.Timer1.Enabled)
+        TransferAll()
         Assert.Equal("1", Scalar("EACS_74", "SELECT count(*) FROM Personnels"))
         Assert.Equal("AKTARILAN :", Form.Label2.Text)
         Assert.Equal({"SORU"}, Answered)
