@@ -322,10 +322,6 @@ Public Class Form1
                 If DataGridView1.Rows(y).Cells(1).Value = dgAction.Rows(GridCount - 1).Cells(1).Value Then Return
             Next
 
-            Aktarilan += 1
-            Label2.Text = "AKTARILAN : " & Aktarilan
-            Label4.Text = "KAYIT EDİLEN " & Aktarilan
-
 
 #Region "VeriEkleme"
 
@@ -406,12 +402,12 @@ Public Class Form1
             Try
                 sqlBaglantisi2.Open()
                 YeniKayit.ExecuteNonQuery()
-            Catch ex As Exception
-                ' The row was not saved, so it is taken off the counts and the error is shown. The
-                ' timer waits while the message is open.
-                Aktarilan -= 1
+                ' Counted only once the row is saved.
+                Aktarilan += 1
                 Label2.Text = "AKTARILAN : " & Aktarilan
                 Label4.Text = "KAYIT EDİLEN " & Aktarilan
+            Catch ex As Exception
+                ' The row was not saved: the error is shown, and the timer waits while it is open.
                 Timer1.Enabled = False
                 MessageBox.Show(dgAction.Rows(GridCount - 1).Cells(1).Value & " : " & ex.Message, "HATA", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Timer1.Enabled = True
