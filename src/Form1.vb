@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 
 Public Class Form1
     Private SQLVarmi As String = ""
-    Private a As String = ""
+    Private AnahtarAdi As String = ""
     ''' <summary>
     ''' Server name used in every connection string, either ".\SQLEXPRESS" or ".". It must be set in
     ''' Form1_Load before any query runs.
@@ -29,22 +29,22 @@ Public Class Form1
         Dim sqlBaglantisi As New SqlClient.SqlConnection("Server=" & AnaFormVeritabaniAdi & ";Database=Master;Integrated Security=SSPI;user=sa")
         Dim CheckCom = New SqlCommand("select * from sys.databases where name='EACS_73'", sqlBaglantisi)
         Dim myReader As SqlDataReader
-        Dim fu As Boolean = False
+        Dim Varmi As Boolean = False
         Try
             sqlBaglantisi.Open()
             myReader = CheckCom.ExecuteReader()
             While (myReader.Read = True)
-                fu = True
+                Varmi = True
             End While
 
         Catch ex As Exception
-            fu = False
+            Varmi = False
         Finally
             sqlBaglantisi.Close()
             sqlBaglantisi.Dispose()
             CheckCom.Dispose()
         End Try
-        Return fu
+        Return Varmi
     End Function
 
 #End Region
@@ -74,7 +74,7 @@ Public Class Form1
         End Try
         If SQLVarmi = "" Then
             Try
-                a = SubKey.OpenSubKey("MSSQL.1").ToString
+                AnahtarAdi = SubKey.OpenSubKey("MSSQL.1").ToString
             Catch ex As Exception
                 Me.Hide()
                 MessageBox.Show("SQL SERVER KURULUM HATASI !", "HATA", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -86,7 +86,7 @@ Public Class Form1
         ' default local instance "." is used.
         SubKey = mainKey.OpenSubKey("Software\Microsoft\Microsoft SQL Server")
         Try
-            a = SubKey.OpenSubKey("SQLEXPRESS").ToString
+            AnahtarAdi = SubKey.OpenSubKey("SQLEXPRESS").ToString
             AnaFormVeritabaniAdi = ".\SQLEXPRESS"
         Catch ex As Exception
             AnaFormVeritabaniAdi = "."
