@@ -9,7 +9,7 @@ Public Class Form1
     ''' Server name used in every connection string, either ".\SQLEXPRESS" or ".". It must be set in
     ''' Form1_Load before any query runs.
     ''' </summary>
-    Private Shared AnaFormVeritabaniAdi As String
+    Private Shared SunucuAdi As String
 #Region "ExitButtonClick"
     ''' <summary>
     ''' End stops the process at once, and no close events run.
@@ -26,7 +26,7 @@ Public Class Form1
     ''' </summary>
     Private Function GetVeritabaniVarmi() As Boolean
 
-        Dim sqlBaglantisi As New SqlClient.SqlConnection("Server=" & AnaFormVeritabaniAdi & ";Database=Master;Integrated Security=SSPI;user=sa")
+        Dim sqlBaglantisi As New SqlClient.SqlConnection("Server=" & SunucuAdi & ";Database=Master;Integrated Security=SSPI;user=sa")
         Dim CheckCom = New SqlCommand("select * from sys.databases where name='EACS_73'", sqlBaglantisi)
         Dim myReader As SqlDataReader
         Dim Varmi As Boolean = False
@@ -87,9 +87,9 @@ Public Class Form1
         SubKey = mainKey.OpenSubKey("Software\Microsoft\Microsoft SQL Server")
         Try
             AnahtarAdi = SubKey.OpenSubKey("SQLEXPRESS").ToString
-            AnaFormVeritabaniAdi = ".\SQLEXPRESS"
+            SunucuAdi = ".\SQLEXPRESS"
         Catch ex As Exception
-            AnaFormVeritabaniAdi = "."
+            SunucuAdi = "."
         End Try
 
 #Region "GridView For PersonnelDB"
@@ -99,7 +99,7 @@ Public Class Form1
             End
         Else
 
-            Dim sqlBaglantisi As New SqlClient.SqlConnection("Server=" & AnaFormVeritabaniAdi & ";Database=EACS_73;Integrated Security=SSPI;user=sa")
+            Dim sqlBaglantisi As New SqlClient.SqlConnection("Server=" & SunucuAdi & ";Database=EACS_73;Integrated Security=SSPI;user=sa")
             Dim sorgu As New SqlClient.SqlDataAdapter("Select * From Personnels order by name asc", sqlBaglantisi)
             Dim veriseti As New DataSet
 
@@ -160,7 +160,7 @@ Public Class Form1
 
 #Region "GridView For PersonnelDB2"
 
-                Dim sqlBaglantisi1 As New SqlClient.SqlConnection("Server=" & AnaFormVeritabaniAdi & ";Database=EACS_73;Integrated Security=SSPI;user=sa")
+                Dim sqlBaglantisi1 As New SqlClient.SqlConnection("Server=" & SunucuAdi & ";Database=EACS_73;Integrated Security=SSPI;user=sa")
                 ' Loaded into the hidden DataGridView2, which holds the source departments until
                 ' the transfer ends and they are copied.
                 Dim sorgu1 As New SqlClient.SqlDataAdapter("Select department, password  From Departments", sqlBaglantisi1)
@@ -169,7 +169,7 @@ Public Class Form1
                 sorgu1.Fill(veriseti1, "Department")
                 DataGridView2.DataSource = veriseti1.Tables("Department")
 
-                Dim sqlBaglantisi_ As New SqlClient.SqlConnection("Server=" & AnaFormVeritabaniAdi & ";Database=EACS_74;Integrated Security=SSPI;user=sa")
+                Dim sqlBaglantisi_ As New SqlClient.SqlConnection("Server=" & SunucuAdi & ";Database=EACS_74;Integrated Security=SSPI;user=sa")
                 Dim sorgu_ As New SqlClient.SqlDataAdapter("Select * From Personnels order by name asc", sqlBaglantisi_)
                 Dim veriseti_ As New DataSet
                 Try
@@ -356,7 +356,7 @@ Public Class Form1
 
 #End Region
 
-            Dim sqlBaglantisi2 As New SqlClient.SqlConnection("Server=" & AnaFormVeritabaniAdi & ";Database=EACS_74;Integrated Security=SSPI;user=sa")
+            Dim sqlBaglantisi2 As New SqlClient.SqlConnection("Server=" & SunucuAdi & ";Database=EACS_74;Integrated Security=SSPI;user=sa")
             Dim YeniKayit As New SqlClient.SqlCommand("Insert Into Personnels" & strKomut, sqlBaglantisi2)
 
             ' The & "" makes a DBNull cell an empty string, so the parameter never carries DBNull.
@@ -434,14 +434,14 @@ Public Class Form1
             ' Button1 returns before this point, so no departments are copied then. A department
             ' is inserted only when no target row has the same name.
             For i = 0 To DataGridView2.Rows.Count - 1
-                Dim sqlBaglantisi1 As New SqlClient.SqlConnection("Server=" & AnaFormVeritabaniAdi & ";Database=EACS_74;Integrated Security=SSPI;user=sa")
+                Dim sqlBaglantisi1 As New SqlClient.SqlConnection("Server=" & SunucuAdi & ";Database=EACS_74;Integrated Security=SSPI;user=sa")
                 Dim sorgu1 As New SqlClient.SqlDataAdapter("Select * From Departments  where department=@department", sqlBaglantisi1)
                 sorgu1.SelectCommand.Parameters.AddWithValue("@department", DataGridView2.Rows(i).Cells(0).Value & "")
                 Dim veriseti1 As New DataSet
 
                 sorgu1.Fill(veriseti1, "Departments")
                 If veriseti1.Tables(0).Rows.Count = 0 Then
-                    Dim sqlBaglantisi2 As New SqlClient.SqlConnection("Server=" & AnaFormVeritabaniAdi & ";Database=EACS_74;Integrated Security=SSPI;user=sa")
+                    Dim sqlBaglantisi2 As New SqlClient.SqlConnection("Server=" & SunucuAdi & ";Database=EACS_74;Integrated Security=SSPI;user=sa")
                     Dim strKomut As String = "Insert Into Departments (department,password) values (@department,@password)"
                     Dim NewOne As New SqlClient.SqlCommand(strKomut, sqlBaglantisi2)
                     NewOne.Parameters.Add("@department", SqlDbType.NVarChar).Value = DataGridView2.Rows(i).Cells(0).Value
@@ -470,7 +470,7 @@ Public Class Form1
 
         ' Reloads the target grid after every tick that gets here, so its count and the card check
         ' see the rows just inserted.
-        Dim sqlBaglantisi_ As New SqlClient.SqlConnection("Server=" & AnaFormVeritabaniAdi & ";Database=EACS_74;Integrated Security=SSPI;user=sa")
+        Dim sqlBaglantisi_ As New SqlClient.SqlConnection("Server=" & SunucuAdi & ";Database=EACS_74;Integrated Security=SSPI;user=sa")
         Dim sorgu_ As New SqlClient.SqlDataAdapter("Select * From Personnels order by name asc", sqlBaglantisi_)
         Dim veriseti_ As New DataSet
         sorgu_.Fill(veriseti_, "Personnels")
