@@ -330,8 +330,8 @@ Public Class Form1
 
             Dim strKomut As String = "(zaman1control,zaman1start,zaman1finish,zaman2control,zaman2start,zaman2finish,zaman3control,zaman3start,zaman3finish,pazartesi,sali,carsamba,persembe,cuma,cumartesi,pazar,KartAta,PersonelDelete,IzinDurumu,IzinTarihi,kartupdate,YetkiUpdate, kartrecord, BirthDate, PersPhoto, PersVoice, BloodGroup, persid, name, surname, department, sifre1, mobil, phone, IdentityNo, SSK, address, apb, voice, sesdosyaismi, IdentitySeri, BirthPlace, Identity_Seri_No, MotherName, MaritarStatus, FatherName, School, E_Mail, PlakaNo, ZiyaretEdilen,"
             Dim TC As String
-            Dim ResimBasimi, AresiveKisiler, PersVoice As Boolean
-            Dim TCs() As Byte
+            Dim ResimBasimi, AresiveKisiler As Boolean
+            Dim PersVoice() As Byte
             ' Adds gate0 through gate75, 76 columns. Mid below drops the trailing comma, so the
             ' list ends in gate75.
             For i = 0 To 75
@@ -340,7 +340,6 @@ Public Class Form1
             TC = dgAction.Rows(GridCount - 1).Cells(232).Value.ToString
             ResimBasimi = dgAction.Rows(GridCount - 1).Cells(28).Value
             AresiveKisiler = False
-            PersVoice = False
             ' Values must line up one for one with the column list: 50 values for the 50 named
             ' columns, then one '1' per gate column from the loop below, 126 in all. BloodGroup
             ' gets a single space and the other columns not carried get ''.
@@ -351,7 +350,7 @@ Public Class Form1
                 strKomut = strKomut & "'1',"
             Next
             ' ReDim gives a one-element byte array, which @PersVoice receives.
-            ReDim TCs(0)
+            ReDim PersVoice(0)
             strKomut = Mid(strKomut, 1, strKomut.Length - 1) & ")"
 
 #End Region
@@ -371,7 +370,7 @@ Public Class Form1
             YeniKayit.Parameters.AddWithValue("@apb", CStr(ResimBasimi))
             YeniKayit.Parameters.AddWithValue("@voice", CStr(AresiveKisiler))
 
-            YeniKayit.Parameters.Add("@PersVoice", SqlDbType.Image).Value = TCs
+            YeniKayit.Parameters.Add("@PersVoice", SqlDbType.Image).Value = PersVoice
 
             YeniKayit.Parameters.Add("@PersPhoto", SqlDbType.Image).Value = DBNull.Value
             YeniKayit.Parameters.Add("@BirthDate", SqlDbType.DateTime).Value = Now
